@@ -45,14 +45,14 @@ Public Class frmAdd
     Me.Show()
     C = Colors
     Select Case C
-      Case frmMain.CarsVariants.Cars
+      Case frmMain.CarsVariants.ColorsCar2
         ComboBox3.Enabled = False
         ComboBox4.Enabled = False
         ' These previews were painted by the selections above, so they are cleared again for the
         ' two-colour variant.
         PictureBox4.BackColor = Color.Transparent
         PictureBox5.BackColor = Color.Transparent
-      Case frmMain.CarsVariants.Cars4
+      Case frmMain.CarsVariants.ColorsCar4
         ComboBox3.Enabled = True
         ComboBox4.Enabled = True
     End Select
@@ -72,7 +72,7 @@ Public Class frmAdd
       TextBox1.SelectionStart = 1
     Else
       Select Case C
-        Case frmMain.CarsVariants.Cars
+        Case frmMain.CarsVariants.ColorsCar2
           ' Names are compared lower-cased, and only against entries of the same variant.
           For i As Integer = 0 To frmMain.CarInfo.Length - 1
             If LCase(frmMain.CarInfo(i).CarName) = D Then
@@ -84,7 +84,7 @@ Public Class frmAdd
           Car2.CarName = TextBox1.Text
           Car2.CarColors(0).Col1 = ComboBox1.SelectedIndex
           Car2.CarColors(0).Col2 = ComboBox2.SelectedIndex
-        Case frmMain.CarsVariants.Cars4
+        Case frmMain.CarsVariants.ColorsCar4
           For i As Integer = 0 To frmMain.CarInfo4.Length - 1
             If LCase(frmMain.CarInfo4(i).CarName) = D Then
               MsgBox("Такое название уже использовано!", MsgBoxStyle.Exclamation, "Предупреждение")
