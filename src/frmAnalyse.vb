@@ -113,13 +113,15 @@ NextColor:
                         id2 = sPairs(Timer).Index
                         For c = 0 To sPairs(Timer).sArr.Length - 1
                             id = sPairs(Timer).sArr(c)
+                            ' A member takes the new index of its group's Index, computed
+                            ' earlier because Index is lower; sIdx counts the members so far.
                             If i = id Then
                                 sIdx += 1
-                                Newid(i) = id2
+                                Newid(i) = Newid(id2)
                             End If
                         Next
                     Next
-                    If Newid(i) = -1 Then Newid(i) = i - (sIdx - 1)
+                    If Newid(i) = -1 Then Newid(i) = i - sIdx
                 Next i
 
                 Me.Text = "Удаление из списка..."
@@ -151,93 +153,17 @@ NextColor:
                 Next i
 
                 ' Kept colors move down by the number of members removed before them: dropping 2
-                ' and 4 from 0..5 puts old 3 at 2 and old 5 at 3.
+                ' and 4 from 0..5 puts old 3 at 2 and old 5 at 3, as Newid says.
                 frmMain.col = Newcol
 
                 Me.Text = "Замена элементов..."
 
-                ' Every Col1 or Col2 holding a member's index is set to its group's Index, which
-                ' is a position counted before the removal.
-                For i = 0 To frmMain.CarInfo.Length - 1
-                    For Timer = 0 To sPairs.Length - 1
-                        id2 = sPairs(Timer).Index
-                        For c = 0 To sPairs(Timer).sArr.Length - 1
-                            id = sPairs(Timer).sArr(c)
-
-                            For sIdx = 0 To frmMain.CarInfo(i).CarColors.Length - 1
-                                If frmMain.CarInfo(i).CarColors(sIdx).Col1 = id Then frmMain.CarInfo(i).CarColors(sIdx).Col1 = id2
-
-                                If frmMain.CarInfo(i).CarColors(sIdx).Col2 = id Then frmMain.CarInfo(i).CarColors(sIdx).Col2 = id2
-
-                            Next
-                        Next
-                    Next
-                Next
-
-                'Для покраски 4 цвета
-                For i = 0 To frmMain.CarInfo4.Length - 1
-                    ' Same remapping for all four slots of the four-color entries.
-                    For Timer = 0 To sPairs.Length - 1
-                        id2 = sPairs(Timer).Index
-                        For c = 0 To sPairs(Timer).sArr.Length - 1
-                            id = sPairs(Timer).sArr(c)
-                            For sIdx = 0 To frmMain.CarInfo4(i).CarColors.Length - 1
-
-                                If frmMain.CarInfo4(i).CarColors(sIdx).Col1 = id Then frmMain.CarInfo4(i).CarColors(sIdx).Col1 = id2
-                                If frmMain.CarInfo4(i).CarColors(sIdx).Col2 = id Then frmMain.CarInfo4(i).CarColors(sIdx).Col2 = id2
-                                If frmMain.CarInfo4(i).CarColors(sIdx).Col3 = id Then frmMain.CarInfo4(i).CarColors(sIdx).Col3 = id2
-                                If frmMain.CarInfo4(i).CarColors(sIdx).Col4 = id Then frmMain.CarInfo4(i).CarColors(sIdx).Col4 = id2
-
-                            Next
-                        Next
-                    Next
-                Next i
+                ' Every colour slot takes its colour's new index.
+                Renumber(Newid)
 
                 Me.Text = "Перезагрузка данных..."
 
-                ' Очищаем список.
-                frmMain.ListView1.Items.Clear()
-
-                Dim curItem As ListViewItem
-
-                For i = 0 To frmMain.col.Length - 1
-
-                    curItem = frmMain.ListView1.Items.Add(i)
-                    ' Without this the item's own style paints every subitem and the swatch color
-                    ' never shows.
-                    curItem.UseItemStyleForSubItems = False
-                    curItem.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, ""))
-                    ' RGB packs the channels into a Win32 color value that FromWin32 turns back
-                    ' into a Color.
-                    curItem.SubItems.Item(1).BackColor = ColorTranslator.FromWin32(RGB(frmMain.col(i).R, frmMain.col(i).G, frmMain.col(i).B))
-
-                Next
-                ' The selectors list indices 0 to the new count minus one, so none offers a
-                ' position past the shortened array.
-                With frmMain.ComboBox1
-                    .Items.Clear()
-                    For i = 0 To frmMain.col.Length - 1
-                        .Items.Add(i)
-                    Next
-                End With
-                With frmMain.ComboBox2
-                    .Items.Clear()
-                    For i = 0 To frmMain.col.Length - 1
-                        .Items.Add(i)
-                    Next
-                End With
-                With frmMain.ComboBox3
-                    .Items.Clear()
-                    For i = 0 To frmMain.col.Length - 1
-                        .Items.Add(i)
-                    Next
-                End With
-                With frmMain.ComboBox4
-                    .Items.Clear()
-                    For i = 0 To frmMain.col.Length - 1
-                        .Items.Add(i)
-                    Next
-                End With
+                ReloadMain()
 
                 Me.Text = "Готово!"
                 frmMain.ReDrawAll()
@@ -392,13 +318,15 @@ NextColor:
                         id2 = sPairs(Timer).Index
                         For c = 0 To sPairs(Timer).sArr.Length - 1
                             id = sPairs(Timer).sArr(c)
+                            ' A member takes the new index of its group's Index, computed
+                            ' earlier because Index is lower; sIdx counts the members so far.
                             If i = id Then
                                 sIdx += 1
-                                Newid(i) = id2
+                                Newid(i) = Newid(id2)
                             End If
                         Next
                     Next
-                    If Newid(i) = -1 Then Newid(i) = i - (sIdx - 1)
+                    If Newid(i) = -1 Then Newid(i) = i - sIdx
                 Next i
 
                 ' Выбираем только элементы, которые являются оригиналами
@@ -429,84 +357,16 @@ NextColor:
                     End If
                 Next i
 
-                ' Same index shift as in Button1_Click; the slots below still receive indices
-                ' counted before the removal.
+                ' Same index shift as in Button1_Click.
                 frmMain.col = Newcol
 
                 Me.Text = "Замена элементов..."
 
-                For i = 0 To frmMain.CarInfo.Length - 1
-                    For Timer = 0 To sPairs.Length - 1
-                        id2 = sPairs(Timer).Index
-                        For c = 0 To sPairs(Timer).sArr.Length - 1
-                            id = sPairs(Timer).sArr(c)
-
-                            For sIdx = 0 To frmMain.CarInfo(i).CarColors.Length - 1
-                                If frmMain.CarInfo(i).CarColors(sIdx).Col1 = id Then frmMain.CarInfo(i).CarColors(sIdx).Col1 = id2
-
-                                If frmMain.CarInfo(i).CarColors(sIdx).Col2 = id Then frmMain.CarInfo(i).CarColors(sIdx).Col2 = id2
-
-                            Next
-                        Next
-                    Next
-                Next
-
-                'Для покраски 4 цвета
-                For i = 0 To frmMain.CarInfo4.Length - 1
-                    For Timer = 0 To sPairs.Length - 1
-                        id2 = sPairs(Timer).Index
-                        For c = 0 To sPairs(Timer).sArr.Length - 1
-                            id = sPairs(Timer).sArr(c)
-                            For sIdx = 0 To frmMain.CarInfo4(i).CarColors.Length - 1
-
-                                If frmMain.CarInfo4(i).CarColors(sIdx).Col1 = id Then frmMain.CarInfo4(i).CarColors(sIdx).Col1 = id2
-                                If frmMain.CarInfo4(i).CarColors(sIdx).Col2 = id Then frmMain.CarInfo4(i).CarColors(sIdx).Col2 = id2
-                                If frmMain.CarInfo4(i).CarColors(sIdx).Col3 = id Then frmMain.CarInfo4(i).CarColors(sIdx).Col3 = id2
-                                If frmMain.CarInfo4(i).CarColors(sIdx).Col4 = id Then frmMain.CarInfo4(i).CarColors(sIdx).Col4 = id2
-
-                            Next
-                        Next
-                    Next
-                Next
+                Renumber(Newid)
 
                 Me.Text = "Перезагрузка данных..."
 
-                ' Очищаем список.
-                frmMain.ListView1.Items.Clear()
-                Dim curItem As ListViewItem
-
-                For i = 0 To frmMain.col.Length - 1
-
-                    curItem = frmMain.ListView1.Items.Add(i)
-                    curItem.UseItemStyleForSubItems = False
-                    curItem.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, ""))
-                    curItem.SubItems.Item(1).BackColor = ColorTranslator.FromWin32(RGB(frmMain.col(i).R, frmMain.col(i).G, frmMain.col(i).B))
-
-                Next
-                With frmMain.ComboBox1
-                    .Items.Clear()
-                    For i = 0 To frmMain.col.Length - 1
-                        .Items.Add(i)
-                    Next
-                End With
-                With frmMain.ComboBox2
-                    .Items.Clear()
-                    For i = 0 To frmMain.col.Length - 1
-                        .Items.Add(i)
-                    Next
-                End With
-                With frmMain.ComboBox3
-                    .Items.Clear()
-                    For i = 0 To frmMain.col.Length - 1
-                        .Items.Add(i)
-                    Next
-                End With
-                With frmMain.ComboBox4
-                    .Items.Clear()
-                    For i = 0 To frmMain.col.Length - 1
-                        .Items.Add(i)
-                    Next
-                End With
+                ReloadMain()
                 Me.Text = "Готово!"
                 frmMain.ReDrawAll()
                 GroupBox1.Enabled = True
@@ -514,6 +374,144 @@ NextColor:
             End If
         Else
             MsgBox("Совпадений не найдено!", 64, "Оптимизация")
+        End If
+    End Sub
+    ''' <summary>
+    ''' Points every colour slot of every two- and four-colour vehicle at Newid(old index). A slot
+    ''' outside the palette is left as it is.
+    ''' </summary>
+    Private Sub Renumber(ByVal Newid() As Integer)
+        Dim i, c As Integer
+        For i = 0 To frmMain.CarInfo.Length - 1
+            For c = 0 To frmMain.CarInfo(i).CarColors.Length - 1
+                With frmMain.CarInfo(i).CarColors(c)
+                    .Col1 = NewIndex(Newid, .Col1)
+                    .Col2 = NewIndex(Newid, .Col2)
+                End With
+            Next
+        Next
+        For i = 0 To frmMain.CarInfo4.Length - 1
+            For c = 0 To frmMain.CarInfo4(i).CarColors.Length - 1
+                With frmMain.CarInfo4(i).CarColors(c)
+                    .Col1 = NewIndex(Newid, .Col1)
+                    .Col2 = NewIndex(Newid, .Col2)
+                    .Col3 = NewIndex(Newid, .Col3)
+                    .Col4 = NewIndex(Newid, .Col4)
+                End With
+            Next
+        Next
+    End Sub
+
+    Private Function NewIndex(ByVal Newid() As Integer, ByVal old As Integer) As Integer
+        If old < 0 Or old > Newid.Length - 1 Then Return old
+        Return Newid(old)
+    End Function
+
+    ''' <summary>
+    ''' Refills the main form's palette list and the four colour selectors from frmMain.col.
+    ''' </summary>
+    Private Sub ReloadMain()
+        Dim i As Integer
+        ' Очищаем список.
+        frmMain.ListView1.Items.Clear()
+
+        Dim curItem As ListViewItem
+
+        For i = 0 To frmMain.col.Length - 1
+
+            curItem = frmMain.ListView1.Items.Add(i)
+            ' Without this the item's own style paints every subitem and the swatch color
+            ' never shows.
+            curItem.UseItemStyleForSubItems = False
+            curItem.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, ""))
+            ' RGB packs the channels into a Win32 color value that FromWin32 turns back
+            ' into a Color.
+            curItem.SubItems.Item(1).BackColor = ColorTranslator.FromWin32(RGB(frmMain.col(i).R, frmMain.col(i).G, frmMain.col(i).B))
+
+        Next
+        ' The selectors list indices 0 to the new count minus one, so none offers a
+        ' position past the shortened array.
+        With frmMain.ComboBox1
+            .Items.Clear()
+            For i = 0 To frmMain.col.Length - 1
+                .Items.Add(i)
+            Next
+        End With
+        With frmMain.ComboBox2
+            .Items.Clear()
+            For i = 0 To frmMain.col.Length - 1
+                .Items.Add(i)
+            Next
+        End With
+        With frmMain.ComboBox3
+            .Items.Clear()
+            For i = 0 To frmMain.col.Length - 1
+                .Items.Add(i)
+            Next
+        End With
+        With frmMain.ComboBox4
+            .Items.Clear()
+            For i = 0 To frmMain.col.Length - 1
+                .Items.Add(i)
+            Next
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Finds the colours that no slot of any two- or four-colour vehicle uses and, after the user
+    ''' agrees, removes them and renumbers the vehicles.
+    ''' </summary>
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        Dim i, sIdx As Integer
+        Dim SuccessString As String
+        Dim Newcol() As frmMain.Colors
+        ' Used(i) tells that some slot holds colour i; a slot outside the palette marks nothing.
+        Dim Used(frmMain.col.Length - 1) As Boolean
+        Dim Newid(frmMain.col.Length - 1) As Integer
+
+        For i = 0 To frmMain.CarInfo.Length - 1
+            For Each cc As frmMain.CarCol In frmMain.CarInfo(i).CarColors
+                For Each id As Integer In {cc.Col1, cc.Col2}
+                    If id >= 0 And id < Used.Length Then Used(id) = True
+                Next
+            Next
+        Next
+        For i = 0 To frmMain.CarInfo4.Length - 1
+            For Each cc As frmMain.CarCol4 In frmMain.CarInfo4(i).CarColors
+                For Each id As Integer In {cc.Col1, cc.Col2, cc.Col3, cc.Col4}
+                    If id >= 0 And id < Used.Length Then Used(id) = True
+                Next
+            Next
+        Next
+
+        ' Kept colours keep their order, so Newid(i) counts the kept colours before i.
+        For i = 0 To Used.Length - 1
+            If Used(i) Then
+                ReDim Preserve Newcol(sIdx)
+                Newcol(sIdx) = frmMain.col(i)
+                Newid(i) = sIdx
+                sIdx += 1
+            Else
+                SuccessString &= i & " "
+            End If
+        Next
+
+        If SuccessString = "" Then
+            MsgBox("Неиспользуемых цветов не найдено!", 64, "Оптимизация")
+            Exit Sub
+        End If
+
+        MsgBox(SuccessString)
+
+        If MsgBox("Найдены неиспользуемые цвета. Удалить их?", 36, "Оптимизация") = 6 Then
+            GroupBox1.Enabled = False
+            frmMain.col = Newcol
+            Renumber(Newid)
+            ReloadMain()
+            Me.Text = "Готово!"
+            frmMain.ReDrawAll()
+            GroupBox1.Enabled = True
+            Timer1.Enabled = True
         End If
     End Sub
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick

@@ -3,7 +3,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Runs a palette action on colour IND(0): 0 copies it, 1 shows it, 2 replaces it, 3 appends
-    ''' new colours, 4 deletes it. Colours are exchanged as "R,G,B" text.
+    ''' new colours, 4 deletes it, 5 opens the palette analysis. Colours are exchanged as "R,G,B"
+    ''' text.
     ''' </summary>
     Public Sub PopUp1(ByVal index As Integer)
         If index = 0 Then
@@ -233,6 +234,8 @@ Partial Public Class frmMain
             End If
 
             ReDrawAll()
+        ElseIf index = 5 Then
+            frmAnalyse.Show()
         End If
     End Sub
 

@@ -185,6 +185,7 @@ NextItem:
             Mpopup.AddNewItem("Заменить строкой")
             Mpopup.AddNewItem("Добавить несколько")
             Mpopup.AddNewItem("Удалить")
+            Mpopup.AddNewItem("Анализ")
             ' The menu is placed relative to the form's Location, offset from the click point.
             Mpopup.Initialize(e.X + Me.Location.X + 15, e.Y + Me.Location.Y + 55)
             popCl = 1

@@ -318,6 +318,8 @@ Partial Public Class frmMain
     Public Sub ReDrawAll()
         ' Needs a selection in both ComboBox1 and ComboBox2, because an index of -1 is outside
         ' col.
+        ' The palette analysis may shrink the palette under the selected colour.
+        If IND(0) > col.Length - 1 Then IND(0) = col.Length - 1
         PictureBox1.BackColor = ColorTranslator.FromWin32(RGB(col(IND(0)).R, col(IND(0)).G, col(IND(0)).B))
         If ListView2.Tag = 2 Then
             ' The handlers are called with Nothing, so they must not use sender or e.

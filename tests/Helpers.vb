@@ -1,5 +1,7 @@
 Imports System.Reflection
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Reaches the program's default forms and a form's Private members, and answers the modal
 ''' dialogs (MsgBox, frmText) that a call opens.
@@ -32,7 +34,9 @@ Public Module Helpers
                                For Each f As Form In Application.OpenForms
                                    If f.Modal And f.Visible And f IsNot last And queue.Count > 0 Then
                                        last = f
-                                       seen.Add(f.Text & "|" & String.Join("|", AllText(f)))
+                                       ' Mono's MessageBox form draws its prompt, kept in msgbox_text.
+                                       Dim prompt = f.GetType().GetField("msgbox_text", Flags)
+                                       seen.Add(f.Text & "|" & If(prompt Is Nothing, String.Join("|", AllText(f)), prompt.GetValue(f)))
                                        queue.Dequeue()(f)
                                        Exit For
                                    End If
@@ -92,6 +96,8 @@ Public Module MainForm
     End Function
 
     Public Function OpenMain(ByVal text As String, Optional ByRef loaded As Boolean = True) As frmMain
+        Global.Carcols_Viewer.My.MyProject.Forms.frmAnalyse = Nothing
+        Global.Carcols_Viewer.My.MyProject.Forms.frmText = Nothing
         Global.Carcols_Viewer.My.MyProject.Forms.frmMain = Nothing
         Dim f As frmMain = Global.Carcols_Viewer.My.MyProject.Forms.frmMain
         ' frmMain_Load reads the test host's own command line and reports it as wrong parameters.
