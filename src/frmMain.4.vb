@@ -425,10 +425,13 @@ NextItem:
         ' SelectedIndex is used directly as the palette index, so the order of the combo must
         ' match col.
         Dim itm As Integer = ComboBox1.SelectedIndex
+        ' Mono raises this with -1 when the selected item is removed, as deleting a colour does.
+        If itm < 0 Then Exit Sub
         PictureBox2.BackColor = System.Drawing.ColorTranslator.FromWin32(RGB(col(itm).R, col(itm).G, col(itm).B))
     End Sub
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         Dim itm As Integer = ComboBox2.SelectedIndex
+        If itm < 0 Then Exit Sub
         PictureBox3.BackColor = System.Drawing.ColorTranslator.FromWin32(RGB(col(itm).R, col(itm).G, col(itm).B))
     End Sub
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click

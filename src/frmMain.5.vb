@@ -277,6 +277,7 @@ Partial Public Class frmMain
 
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         Dim Index As Integer = ComboBox3.SelectedIndex
+        If Index < 0 Then Exit Sub
 		' The picker's selected index is a palette index, so the combo items must be listed in
 		' palette order.
 		PictureBox4.BackColor = ColorTranslator.FromWin32(RGB(col(Index).R, col(Index).G, col(Index).B))
@@ -284,6 +285,7 @@ Partial Public Class frmMain
 
     Private Sub ComboBox4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox4.SelectedIndexChanged
 		Dim Index As Integer = ComboBox4.SelectedIndex
+		If Index < 0 Then Exit Sub
 		PictureBox5.BackColor = ColorTranslator.FromWin32(RGB(col(Index).R, col(Index).G, col(Index).B))
     End Sub
 
