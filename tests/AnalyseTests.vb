@@ -44,8 +44,8 @@ Public Class AnalyseTests
     ''' <summary>Similar colours (Button2, tolerance 5): 2 joins 0, and 4, near 2 but not 0, joins 2.</summary>
     <Fact>
     Public Sub SimilarColoursAreMergedAndEveryVehicleKeepsItsColours()
-        Dim f = OpenMain("col" & vbCrLf & "100,50,20" & vbCrLf & "0,0,255" & vbCrLf & "104,50,20" & vbCrLf & "0,255,0" & vbCrLf & "108,50,20" & vbCrLf & "end" & vbCrLf &
-                         "car" & vbCrLf & "a, 3,4, 2,1" & vbCrLf & "end" & vbCrLf & "car4" & vbCrLf & "b, 4,3,2,1" & vbCrLf & "end")
+        Dim f = OpenMain(Dat("col", "100,50,20", "0,0,255", "104,50,20", "0,255,0", "108,50,20", "end",
+                             "car", "a, 3,4, 2,1", "end", "car4", "b, 4,3,2,1", "end"))
         Dim a = OpenAnalyse(f)
         Dim seen = Answer(AddressOf a.Button2.PerformClick, Reply(DialogResult.OK), Reply(DialogResult.No))
         Assert.Contains("0 :2 " & vbNewLine & "2 :4", seen(0))
@@ -63,9 +63,8 @@ Public Class AnalyseTests
     ''' </summary>
     <Fact>
     Public Sub UnusedColoursAreFoundAndRemoved()
-        Dim f = OpenMain("col" & vbCrLf & "255,0,0" & vbCrLf & "1,1,1" & vbCrLf & "0,0,255" & vbCrLf & "2,2,2" & vbCrLf & "0,255,0" & vbCrLf & "end" & vbCrLf &
-                         "car" & vbCrLf & "a, 4,2, 0,9" & vbCrLf & "end" & vbCrLf & "car4" & vbCrLf & "b, 0,2,4,0" & vbCrLf & "end")
-        Dim before = f.CarInfo4(0).CarColors(0)
+        Dim f = OpenMain(Dat("col", "255,0,0", "1,1,1", "0,0,255", "2,2,2", "0,255,0", "end",
+                             "car", "a, 4,2, 0,9", "end", "car4", "b, 0,2,4,0", "end"))
         Dim a = OpenAnalyse(f)
         Dim seen = Answer(AddressOf a.Button3.PerformClick, Reply(DialogResult.OK), Reply(DialogResult.Yes))
         Assert.Contains("1 3", seen(0))

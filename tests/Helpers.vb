@@ -13,8 +13,11 @@ Public Module Helpers
         Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
     End Function
 
+    ''' <summary>A Private field, or the property that a WithEvents field stands behind.</summary>
     Public Function GetPrivate(ByVal target As Object, ByVal name As String) As Object
-        Return target.GetType().GetField(name, Flags).GetValue(target)
+        Dim field = target.GetType().GetField(name, Flags)
+        If field Is Nothing Then Return target.GetType().GetProperty(name, Flags).GetValue(target)
+        Return field.GetValue(target)
     End Function
 
     Public Sub SetPrivate(ByVal target As Object, ByVal name As String, ByVal value As Object)
@@ -31,8 +34,10 @@ Public Module Helpers
         Dim last As Form = Nothing
         Dim t As New Timer With {.Interval = 30}
         AddHandler t.Tick, Sub()
+                               ' The dialog answered last may take a moment to close.
+                               If last IsNot Nothing AndAlso last.Visible Then Return
                                For Each f As Form In Application.OpenForms
-                                   If f.Modal And f.Visible And f IsNot last And queue.Count > 0 Then
+                                   If f.Modal And f.Visible And queue.Count > 0 Then
                                        last = f
                                        ' Mono's MessageBox form draws its prompt, kept in msgbox_text.
                                        Dim prompt = f.GetType().GetField("msgbox_text", Flags)
@@ -83,11 +88,14 @@ End Module
 ''' frmMain's own LoadFile, as the Open menu does.
 ''' </summary>
 Public Module MainForm
-    Public Const Sample As String =
-        "# test file" & vbCrLf &
-        "col" & vbCrLf & "255,0,0" & vbCrLf & "0,0,255" & vbCrLf & "255,0,0" & vbCrLf & "0,255,0" & vbCrLf & "end" & vbCrLf &
-        "car" & vbCrLf & "alpha, 3,1, 0,2" & vbCrLf & "beta, 1,1" & vbCrLf & "end" & vbCrLf &
-        "car4" & vbCrLf & "gamma, 0,1,2,3" & vbCrLf & "delta, 3,3,3,3, 1,1,1,1" & vbCrLf & "end"
+    ''' <summary>Palette 0 red, 1 blue, 2 red, 3 green; two two-colour and two four-colour vehicles.</summary>
+    Public ReadOnly Sample As String = Dat("# test file", "col", "255,0,0", "0,0,255", "255,0,0", "0,255,0", "end",
+                                           "car", "alpha, 3,1, 0,2", "beta, 1,1", "end",
+                                           "car4", "gamma, 0,1,2,3", "delta, 3,3,3,3, 1,1,1,1", "end")
+
+    Public Function Dat(ParamArray lines() As String) As String
+        Return String.Join(vbCrLf, lines)
+    End Function
 
     Public Function TempFile(ByVal text As String) As String
         Dim p As String = IO.Path.GetTempFileName()
@@ -105,6 +113,8 @@ Public Module MainForm
         Application.DoEvents()
         SetPrivate(f, "File", TempFile(text))
         loaded = CallPrivate(f, "LoadFile")
+        ' As the Open menu does after a good load.
+        If loaded Then CallPrivate(f, "UnLockAll")
         Application.DoEvents()
         Return f
     End Function
