@@ -379,11 +379,12 @@ Partial Public Class frmMain
                     i = i + 1
                 End If
             Next
-            ListView3.Items(0).Selected = True
             CarInfo4 = Nothing
             ReDim CarInfo4(CarColoss.Length - 1)
             CarInfo4 = CarColoss
             CarColoss = Nothing
+            ' Selecting shows the new first vehicle, so it comes after the array is replaced.
+            ListView3.Items(0).Selected = True
         Else
             MsgBox("Невозможно удалить единственный элемент в списке!", MsgBoxStyle.Exclamation, "Предупреждение")
         End If
@@ -424,11 +425,12 @@ Partial Public Class frmMain
                     i = i + 1
                 End If
             Next
-            List2.Items(0).Selected = True
             CarInfo = Nothing
             ReDim CarInfo(CarColoss.Length - 1)
             CarInfo = CarColoss
             CarColoss = Nothing
+            ' Selecting shows the new first vehicle, so it comes after the array is replaced.
+            List2.Items(0).Selected = True
         Else
             MsgBox("Невозможно удалить единственный элемент в списке!", MsgBoxStyle.Exclamation, "Предупреждение")
         End If
