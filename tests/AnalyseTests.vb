@@ -17,7 +17,7 @@ Public Class AnalyseTests
     End Function
 
     Private Function OpenAnalyse(ByVal f As frmMain) As frmAnalyse
-        f.PopUp1(5)
+        MenuClick(f, "ListView1_MouseClick", 5)
         Return Global.Carcols_Viewer.My.MyProject.Forms.frmAnalyse
     End Function
 

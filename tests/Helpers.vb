@@ -103,6 +103,18 @@ Public Module MainForm
         Return p
     End Function
 
+    ''' <summary>
+    ''' Right-clicks a list through its MouseClick handler (as ListView1_MouseClick), then clicks an
+    ''' entry of the pop-up menu it shows.
+    ''' </summary>
+    Public Sub MenuClick(ByVal f As frmMain, ByVal handler As String, ByVal entry As Integer)
+        CallPrivate(f, handler, f, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+        Dim menu As frmPopUp = GetPrivate(f, "Mpopup")
+        Assert.True(menu.Visible)
+        CType(menu.Controls(entry), Button).PerformClick()
+        Assert.False(menu.Visible)
+    End Sub
+
     Public Function OpenMain(ByVal text As String, Optional ByRef loaded As Boolean = True) As frmMain
         Global.Carcols_Viewer.My.MyProject.Forms.frmAnalyse = Nothing
         Global.Carcols_Viewer.My.MyProject.Forms.frmText = Nothing

@@ -128,14 +128,14 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' Show, replace and add colours through frmText: values over 255 are capped, missing values
+    ''' Show (through the palette menu), replace and add colours through frmText: values over 255 are capped, missing values
     ''' read as 0, each line adds a colour, and a blank result leaves the colour.
     ''' </summary>
     <Fact>
     Public Sub ShowReplaceAndAddColoursByText()
         Dim f = OpenMain(Sample)
         f.ListView1.Items(1).Selected = True
-        Dim seen = Answer(Sub() f.PopUp1(1), Reply(DialogResult.OK))
+        Dim seen = Answer(Sub() MenuClick(f, "ListView1_MouseClick", 1), Reply(DialogResult.OK))
         Assert.StartsWith("Просмотр|", seen(0))
         Assert.Contains("|0,0,255", seen(0))
 
