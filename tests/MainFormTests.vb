@@ -159,4 +159,20 @@ Public Class MainFormTests
         Answer(Sub() f.PopUp1(2), Reply(DialogResult.Cancel))
         Assert.Equal({255, 7, 0}, Rgb(f.col(1)))
     End Sub
+
+    ''' <summary>The _debug_ menu: the file's text, and the command-line pieces that Load read.</summary>
+    <Fact>
+    Public Sub DebugMenuShowsFileTextAndCommandLineKeys()
+        Dim f = OpenMain(Sample)
+        Dim seen = Answer(Sub() CallPrivate(f, "outprintToolStripMenuItem_Click", Nothing, EventArgs.Empty), Reply(DialogResult.OK))
+        Assert.Contains("car4" & vbCrLf & "gamma, 0,1,2,3" & vbCrLf & "delta, 3,3,3,3, 1,1,1,1", seen(0))
+        Dim keys As String = ""
+        Answer(Sub() CallPrivate(f, "ViewRunKeys_Click", Nothing, EventArgs.Empty),
+               Sub(d)
+                   keys = String.Join(";", CType(d, frmText).ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text))
+                   d.DialogResult = DialogResult.OK
+               End Sub)
+        ' The test host's own arguments are one piece, which is no file.
+        Assert.Equal("1 " & Trim(Command()), keys)
+    End Sub
 End Class
