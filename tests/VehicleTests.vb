@@ -40,7 +40,10 @@ Public Class VehicleTests
         Assert.Equal("1,2,3,0", Groups(f.CarInfo4(2)))
     End Sub
 
-    ''' <summary>A name that is empty, starts with a digit or is in use (any case) is refused; Cancel adds nothing.</summary>
+    ''' <summary>
+    ''' A name that is empty, starts with a digit or is in use (any case) among vehicles of its kind
+    ''' is refused; Cancel adds nothing.
+    ''' </summary>
     <Fact>
     Public Sub FrmAddRefusesBadNames()
         Dim f = OpenMain(Sample)
@@ -57,6 +60,12 @@ Public Class VehicleTests
         Assert.True(f.Enabled)
         Assert.Equal(2, f.CarInfo4.Length)
         Assert.Equal(2, f.ListView3.Items.Count)
+
+        f.Button8.PerformClick()
+        a.TextBox1.Text = "Beta"
+        Assert.Contains("уже использовано", Answer(AddressOf a.cmdOk.PerformClick, Reply(DialogResult.OK))(0))
+        a.cmdCancel.PerformClick()
+        Assert.Equal(2, f.CarInfo.Length)
     End Sub
 
     ''' <summary>Deleting the selected vehicle renumbers the list and shows the new first one; the last one stays.</summary>
