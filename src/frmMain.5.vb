@@ -293,6 +293,7 @@ Partial Public Class frmMain
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         ' The main form stays disabled until fAdd raises Clicked.
         Me.Enabled = False
+        If fAdd.IsDisposed Then fAdd = New frmAdd
         fAdd.GetColors(CarsVariants.ColorsCar2)
     End Sub
 
@@ -341,6 +342,7 @@ Partial Public Class frmMain
 #Region "Добавляем 4-х цветную машину"
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
         Me.Enabled = False
+        If fAdd.IsDisposed Then fAdd = New frmAdd
         fAdd.GetColors(CarsVariants.ColorsCar4)
     End Sub
 #End Region

@@ -54,7 +54,7 @@ Partial Public Class frmMain
     Public CarInfo() As Cars
     Public CarInfo4() As Cars4
     ''' <summary>
-    ''' Each of these forms is created once, along with the main form. WithEvents lets this form
+    ''' Each of these forms is first created along with the main form. WithEvents lets this form
     ''' handle their events.
     ''' </summary>
     Private WithEvents fAdd As New frmAdd

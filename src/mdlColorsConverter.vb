@@ -95,14 +95,14 @@ Module mdlColorsConverter
     End Function
     Function RGBToYIQ(ByRef From As RGBType) As YIQ
         On Error Resume Next
-        RGBToYIQ.Y = 0.114 * From.R + 0.587 * From.G + 0.299 * From.B
-        RGBToYIQ.I = 0.322 * From.R - 0.274 * From.G + 0.596 * From.B
-        RGBToYIQ.Q = 0.311 * From.R - 0.523 * From.G + 0.212 * From.B
+        RGBToYIQ.Y = 0.299 * From.R + 0.587 * From.G + 0.114 * From.B
+        RGBToYIQ.I = 0.596 * From.R - 0.274 * From.G - 0.322 * From.B
+        RGBToYIQ.Q = 0.212 * From.R - 0.523 * From.G + 0.311 * From.B
     End Function
     Function HexToRGB(ByVal From As String) As RGBType
-        HexToRGB.B = "&H" & Mid(From, 2, 2)
-        HexToRGB.G = "&H" & Mid(From, 4, 2)
-        HexToRGB.R = "&H" & Right(From, 2)
+        HexToRGB.R = "&H" & Mid(Right("000000" & From, 6), 1, 2)
+        HexToRGB.G = "&H" & Mid(Right("000000" & From, 6), 3, 2)
+        HexToRGB.B = "&H" & Right("000000" & From, 2)
     End Function
     Function HexVBToRGB(ByVal From As String) As RGBType
         HexVBToRGB.R = "&H" & Mid(From, 3, 2)
@@ -141,9 +141,9 @@ Module mdlColorsConverter
         End If
     End Function
     Function YUVToRGB(ByRef From As YUV) As RGBType
-        YUVToRGB.R = From.Y + CShort(CShort(CShort(From.U) * 2.0 And &HFFFFS) - 256)
-        YUVToRGB.G = From.Y + CShort(CShort(CShort(From.V) * 2.0 And &HFFFFS) - 256)
-        YUVToRGB.B = (From.Y - 0.299 * YUVToRGB.R - 0.114 * YUVToRGB.B) / 0.587
+        YUVToRGB.R = Math.Min(255, Math.Max(0, From.Y + CShort(CShort(CShort(From.U) * 2.0 And &HFFFFS) - 256)))
+        YUVToRGB.B = Math.Min(255, Math.Max(0, From.Y + CShort(CShort(CShort(From.V) * 2.0 And &HFFFFS) - 256)))
+        YUVToRGB.G = Math.Min(255, Math.Max(0, (From.Y - 0.299 * YUVToRGB.R - 0.114 * YUVToRGB.B) / 0.587))
     End Function
     Function YIQToRGB(ByRef From As YIQ) As RGBType
         On Error Resume Next

@@ -26,16 +26,28 @@ Public Class ConverterTests
         Assert.Equal({0, 100, 255}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
         Convert(f, 1, "10", "20", "30", "40")
         AssertPickers(f, mdlColorsConverter.CMYKToRGB(New mdlColorsConverter.CMYK With {.C = 10, .M = 20, .Y = 30, .K = 40}))
-        Convert(f, 2, "124", "166", "91")
-        AssertPickers(f, mdlColorsConverter.YUVToRGB(New mdlColorsConverter.YUV With {.Y = 124, .U = 166, .V = 91}))
-        Convert(f, 3, "100", "20", "10")
-        AssertPickers(f, mdlColorsConverter.YIQToRGB(New mdlColorsConverter.YIQ With {.Y = 100, .I = 20, .Q = 10}))
+        ' The Y, U, V and the Y, I, Q that "из RGB" shows give the colour back; green's G is capped at 255.
+        For Each c In {New mdlColorsConverter.RGBType With {.R = 255, .G = 255, .B = 255}, New mdlColorsConverter.RGBType With {.G = 255}}
+            Dim yuv = mdlColorsConverter.RGBToYUV(c)
+            Convert(f, 2, yuv.Y, yuv.U, yuv.V)
+            AssertPickers(f, c)
+        Next
+        Dim red As New mdlColorsConverter.RGBType With {.R = 255}
+        Dim yiq = mdlColorsConverter.RGBToYIQ(red)
+        Assert.Equal({76, 152, 54}, {yiq.Y, yiq.I, yiq.Q})
+        Convert(f, 3, yiq.Y, yiq.I, yiq.Q)
+        AssertPickers(f, red)
         Convert(f, 4, "3302600")
         Assert.Equal({200, 100, 50}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
         Convert(f, 4, "99999999")
         Assert.Equal({255, 255, 255}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
-        Convert(f, 5, "C86432")
-        AssertPickers(f, mdlColorsConverter.HexToRGB("C86432"))
+        ' HEX is RRGGBB without its leading zeros.
+        Convert(f, 5, "FF0000")
+        AssertPickers(f, red)
+        Convert(f, 5, "FF")
+        Assert.Equal({0, 0, 255}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
+        Convert(f, 5, "")
+        Assert.Equal({0, 0, 0}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
         Convert(f, 6, "10", "", "400")
         Assert.Equal({10, 0, 255}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
     End Sub
@@ -56,7 +68,7 @@ Public Class ConverterTests
         For Each line In {"CMY :" & vbTab & "C=55" & vbTab & "M=155" & vbTab & "Y=205",
                           "CMYK :" & vbTab & "C=0" & vbTab & "M=100" & vbTab & "Y=150" & vbTab & "K=55",
                           "YUV :" & vbTab & "Y=124" & vbTab & "U=166" & vbTab & "V=91",
-                          "YIQ :" & vbTab & "Y=96" & vbTab & "I=67" & vbTab & "Q=20",
+                          "YIQ :" & vbTab & "Y=124" & vbTab & "I=76" & vbTab & "Q=6",
                           "Dec :" & vbTab & "3302600", "HEX :" & vbTab & "#C86432"}
             Assert.Contains(line & vbCrLf, text)
         Next

@@ -40,6 +40,21 @@ Public Class VehicleTests
         Assert.Equal("1,2,3,0", Groups(f.CarInfo4(2)))
     End Sub
 
+    ''' <summary>Once the dialog is closed as its close box does, "Добавить" opens it again and it adds.</summary>
+    <Fact>
+    Public Sub FrmAddOpensAgainAfterItsCloseBox()
+        Dim f = OpenMain(Sample)
+        f.Button8.PerformClick()
+        CType(GetPrivate(f, "fAdd"), frmAdd).Close()
+        Assert.True(f.Enabled)
+        f.Button8.PerformClick()
+        Dim a As frmAdd = GetPrivate(f, "fAdd")
+        Assert.True(a.Visible)
+        a.TextBox1.Text = "Omega"
+        a.cmdOk.PerformClick()
+        Assert.Equal("1:alpha 2:beta 3:Omega", Names(f.List2))
+    End Sub
+
     ''' <summary>
     ''' A name that is empty, starts with a digit or is in use (any case) among vehicles of its kind
     ''' is refused; Cancel adds nothing.
