@@ -90,9 +90,11 @@ Partial Public Class frmMain
                     If str1(2) > 255 Then str1(2) = 255
 
                     ' The new item text equals the old count, which is also the index j the colour
-                    ' receives. This keeps both combos at one item per colour.
+                    ' receives. This keeps all four combos at one item per colour.
                     ComboBox1.Items.Add(CStr(ComboBox1.Items.Count))
                     ComboBox2.Items.Add(CStr(ComboBox2.Items.Count))
+                    ComboBox3.Items.Add(CStr(ComboBox3.Items.Count))
+                    ComboBox4.Items.Add(CStr(ComboBox4.Items.Count))
 
                     Dim j = col.Length
                     ' Grows the array by exactly one and keeps the existing entries.
@@ -219,10 +221,10 @@ Partial Public Class frmMain
 
             col = newCol
             newCol = Nothing
-            ComboBox1.Items.Remove(ComboBox1.Items.Count - 1)
-            ComboBox2.Items.Remove(ComboBox2.Items.Count - 1)
-            ComboBox3.Items.Remove(ComboBox3.Items.Count - 1)
-            ComboBox4.Items.Remove(ComboBox4.Items.Count - 1)
+            ComboBox1.Items.RemoveAt(ComboBox1.Items.Count - 1)
+            ComboBox2.Items.RemoveAt(ComboBox2.Items.Count - 1)
+            ComboBox3.Items.RemoveAt(ComboBox3.Items.Count - 1)
+            ComboBox4.Items.RemoveAt(ComboBox4.Items.Count - 1)
 
             i = IND(0)
 

@@ -402,6 +402,8 @@ NextItem:
         ' and col(5) is filled.
         ComboBox1.Items.Add(CStr(ComboBox1.Items.Count))
         ComboBox2.Items.Add(CStr(ComboBox2.Items.Count))
+        ComboBox3.Items.Add(CStr(ComboBox3.Items.Count))
+        ComboBox4.Items.Add(CStr(ComboBox4.Items.Count))
 
         Dim i As Integer = col.Length
         ' ReDim Preserve to an upper bound of col.Length grows the palette by exactly one entry.

@@ -14,6 +14,8 @@ Partial Public Class frmMain
 
         ComboBox1.Items.Clear()
         ComboBox2.Items.Clear()
+        ComboBox3.Items.Clear()
+        ComboBox4.Items.Clear()
         ListView1.Items.Clear()
         List2.Items.Clear()
         ListView3.Items.Clear()
@@ -27,6 +29,7 @@ Partial Public Class frmMain
             ReDim CarInfo(0).CarColors(0)
             ReDim CarInfo4(0)
             ReDim CarInfo4(0).CarColors(0)
+            ReDim IND(10)
             FileFormat = ""
             GroupBox2.Enabled = False
             FileOpen(f, File, OpenMode.Input, OpenAccess.Read, OpenShare.LockWrite)

@@ -44,6 +44,25 @@ Public Class MainFormTests
         Assert.Equal(3, f.ComboBox1.SelectedIndex)
     End Sub
 
+    ''' <summary>Each colour combo lists exactly the palette, and its last entry can be chosen.</summary>
+    Private Sub AssertCombosFollowPalette(ByVal f As frmMain)
+        For Each c In {f.ComboBox1, f.ComboBox2, f.ComboBox3, f.ComboBox4}
+            Assert.Equal(f.col.Length, c.Items.Count)
+            c.SelectedIndex = c.Items.Count - 1
+        Next
+    End Sub
+
+    ''' <summary>A smaller file loads over a larger one while rows past its lists are selected.</summary>
+    <Fact>
+    Public Sub SmallerFileLoadsOverALargerOne()
+        Dim f = OpenMain(Sample)
+        f.ListView1.Items(3).Selected = True
+        f.List2.Items(1).Selected = True
+        SetPrivate(f, "File", TempFile(Dat("col", "1,2,3", "4,5,6", "end", "car", "a, 0,1", "end")))
+        Assert.True(CallPrivate(f, "LoadFile"))
+        AssertCombosFollowPalette(f)
+    End Sub
+
     <Fact>
     Public Sub LoadFileRefusesAColourValueOver255()
         Dim loaded As Boolean = True
@@ -99,7 +118,12 @@ Public Class MainFormTests
         Assert.Equal(5, f.col.Length)
         Assert.Equal({10, 20, 30}, Rgb(f.col(4)))
         Assert.Equal(5, f.ListView1.Items.Count)
-        Assert.Equal(5, f.ComboBox2.Items.Count)
+        AssertCombosFollowPalette(f)
+
+        ' Deleting another colour, with "No", takes the last entry off every combo.
+        f.ListView1.Items(1).Selected = True
+        Answer(Sub() f.PopUp1(4), Reply(DialogResult.No))
+        AssertCombosFollowPalette(f)
     End Sub
 
     ''' <summary>Deleting colour 1 with "Yes" and colour 2 chosen: 2 and 3 move down to 1 and 2.</summary>
@@ -155,6 +179,7 @@ Public Class MainFormTests
         Assert.Equal({1, 2, 3}, Rgb(f.col(4)))
         Assert.Equal({255, 0, 0}, Rgb(f.col(5)))
         Assert.Equal(6, f.ListView1.Items.Count)
+        Assert.Equal(6, f.ComboBox4.Items.Count)
 
         Answer(Sub() f.PopUp1(2), Reply(DialogResult.Cancel))
         Assert.Equal({255, 7, 0}, Rgb(f.col(1)))
