@@ -100,9 +100,10 @@ Module mdlColorsConverter
         RGBToYIQ.Q = 0.212 * From.R - 0.523 * From.G + 0.311 * From.B
     End Function
     Function HexToRGB(ByVal From As String) As RGBType
-        HexToRGB.R = "&H" & Mid(Right("000000" & From, 6), 1, 2)
-        HexToRGB.G = "&H" & Mid(Right("000000" & From, 6), 3, 2)
-        HexToRGB.B = "&H" & Right("000000" & From, 2)
+        From = Right("000000" & From, 6)
+        HexToRGB.R = "&H" & Mid(From, 1, 2)
+        HexToRGB.G = "&H" & Mid(From, 3, 2)
+        HexToRGB.B = "&H" & Right(From, 2)
     End Function
     Function HexVBToRGB(ByVal From As String) As RGBType
         HexVBToRGB.R = "&H" & Mid(From, 3, 2)
