@@ -245,12 +245,14 @@ NextColor:
                 ' Проверяем - первый ли это цвет не найденной пары и если нет, то проверяем все предыдущие пары с тем же индексом.
                 If Not IsNothing(sPairs) Then
 
-                    ' Same skip rule as in Button1_Click.
+                    ' Same skip rule as in Button1_Click. A member of an earlier group opens
+                    ' no group of its own, so no colour joins one beyond the original's tolerance.
                     For id2 = 0 To sPairs.Length - 1
                         If Timer = sPairs(id2).Index Then GoTo NextColor
 
                         For c = 0 To sPairs(id2).sArr.Length - 1
                             If Timer = sPairs(id2).sArr(c) Then GoTo NextColor 'Если текущий цвет уже входит в пару - проверять самого себя не надо
+                            If i = sPairs(id2).sArr(c) Then GoTo NextColor
                         Next
                     Next
                 End If

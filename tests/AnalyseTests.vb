@@ -41,19 +41,19 @@ Public Class AnalyseTests
         a.Close()
     End Sub
 
-    ''' <summary>Similar colours (Button2, tolerance 5): 2 joins 0, and 4, near 2 but not 0, joins 2.</summary>
+    ''' <summary>Similar colours (Button2, tolerance 5): 2 joins 0; 4, near 2 but not 0, stays.</summary>
     <Fact>
     Public Sub SimilarColoursAreMergedAndEveryVehicleKeepsItsColours()
         Dim f = OpenMain(Dat("col", "100,50,20", "0,0,255", "104,50,20", "0,255,0", "108,50,20", "end",
                              "car", "a, 3,4, 2,1", "end", "car4", "b, 4,3,2,1", "end"))
         Dim a = OpenAnalyse(f)
         Dim seen = Answer(AddressOf a.Button2.PerformClick, Reply(DialogResult.OK), Reply(DialogResult.No))
-        Assert.Contains("0 :2 " & vbNewLine & "2 :4", seen(0))
+        Assert.EndsWith(vbNewLine & "0 :2 ", seen(0))
         Assert.Equal(5, f.col.Length)
         Answer(AddressOf a.Button2.PerformClick, Reply(DialogResult.OK), Reply(DialogResult.Yes))
-        Assert.Equal(3, f.col.Length)
-        Assert.Equal({2, 0, 0, 1}, {f.CarInfo(0).CarColors(0).Col1, f.CarInfo(0).CarColors(0).Col2, f.CarInfo(0).CarColors(1).Col1, f.CarInfo(0).CarColors(1).Col2})
-        Assert.Equal({0, 2, 0, 1}, {f.CarInfo4(0).CarColors(0).Col1, f.CarInfo4(0).CarColors(0).Col2, f.CarInfo4(0).CarColors(0).Col3, f.CarInfo4(0).CarColors(0).Col4})
+        Assert.Equal({100, 0, 0, 108}, f.col.Select(Function(c) CInt(c.R)))
+        Assert.Equal({2, 3, 0, 1}, {f.CarInfo(0).CarColors(0).Col1, f.CarInfo(0).CarColors(0).Col2, f.CarInfo(0).CarColors(1).Col1, f.CarInfo(0).CarColors(1).Col2})
+        Assert.Equal({3, 2, 0, 1}, {f.CarInfo4(0).CarColors(0).Col1, f.CarInfo4(0).CarColors(0).Col2, f.CarInfo4(0).CarColors(0).Col3, f.CarInfo4(0).CarColors(0).Col4})
         a.Close()
     End Sub
 
