@@ -71,6 +71,8 @@ Public Class frmColors
         ' Backspace is added to every mode's set so the KeyPress filter still lets the user delete
         ' characters.
         lett = lett + Chr(8)
+        ' HEX letters left in TextBox1 are dropped when another mode takes over.
+        TextBox_TextChanged(TextBox1, e)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -216,6 +218,19 @@ Public Class frmColors
         e.KeyChar = e.KeyChar.ToString.ToUpper
         If InStr(lett, e.KeyChar) = 0 Then e.KeyChar = vbNullChar
         If TextBox4.TextLength = 0 And e.KeyChar = "0" Then e.KeyChar = vbNullChar
+    End Sub
+
+    ''' <summary>
+    ''' Pasted text skips the KeyPress filters, so any character that lett does not hold is dropped
+    ''' here as well.
+    ''' </summary>
+    Private Sub TextBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged, TextBox2.TextChanged, TextBox3.TextChanged, TextBox4.TextChanged
+        Dim Box As TextBox = sender
+        Dim T As String = ""
+        For Each ch As Char In Box.Text.ToUpper
+            If InStr(lett, ch) > 0 Then T &= ch
+        Next
+        If T <> Box.Text Then Box.Text = T
     End Sub
 
     Private Sub TextBox1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyUp

@@ -106,9 +106,9 @@ Module mdlColorsConverter
         HexToRGB.B = "&H" & Right(From, 2)
     End Function
     Function HexVBToRGB(ByVal From As String) As RGBType
-        HexVBToRGB.R = "&H" & Mid(From, 3, 2)
+        HexVBToRGB.B = "&H" & Mid(From, 3, 2)
         HexVBToRGB.G = "&H" & Mid(From, 5, 2)
-        HexVBToRGB.B = "&H" & Right(From, 2)
+        HexVBToRGB.R = "&H" & Right(From, 2)
     End Function
     ''' <summary>
     ''' Reverses RGB packing: the low byte is R. 65536*30 + 256*20 + 10 gives R=10, G=20, B=30.
@@ -148,9 +148,9 @@ Module mdlColorsConverter
     End Function
     Function YIQToRGB(ByRef From As YIQ) As RGBType
         On Error Resume Next
-        YIQToRGB.R = From.Y + 0.956 * From.I + 0.621 * From.Q
-        YIQToRGB.G = From.Y - 0.272 * From.I - 0.647 * From.Q
-        YIQToRGB.B = From.Y - 1.105 * From.I + 1.702 * From.Q
+        YIQToRGB.R = Math.Min(255, Math.Max(0, From.Y + 0.956 * From.I + 0.621 * From.Q))
+        YIQToRGB.G = Math.Min(255, Math.Max(0, From.Y - 0.272 * From.I - 0.647 * From.Q))
+        YIQToRGB.B = Math.Min(255, Math.Max(0, From.Y - 1.105 * From.I + 1.702 * From.Q))
     End Function
     Private Function MaxValue(ByVal Val1 As Byte, ByVal Val2 As Byte, ByVal Val3 As Byte) As Byte
         If Val1 > Val2 Then MaxValue = Val1 Else MaxValue = Val2

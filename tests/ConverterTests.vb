@@ -50,6 +50,15 @@ Public Class ConverterTests
         Assert.Equal({0, 0, 0}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
         Convert(f, 6, "10", "", "400")
         Assert.Equal({10, 0, 255}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
+        ' Text that skips the key filter, pasted or left from HEX, keeps only what the mode takes.
+        Convert(f, 4, "1x2")
+        Assert.Equal({12, 0, 0}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
+        Answer(Sub() f.PopUp5(0), Sub(d)
+                                      Dim c As frmColors = d
+                                      c.ComboBox1.SelectedIndex = 5 : c.TextBox1.Text = "1F"
+                                      c.ComboBox1.SelectedIndex = 6 : c.Button1.PerformClick()
+                                  End Sub)
+        Assert.Equal({1, 0, 0}, {f.lr1.SelectedIndex, f.lg1.SelectedIndex, f.lb1.SelectedIndex})
     End Sub
 
     <Fact>
@@ -72,5 +81,7 @@ Public Class ConverterTests
                           "Dec :" & vbTab & "3302600", "HEX :" & vbTab & "#C86432"}
             Assert.Contains(line & vbCrLf, text)
         Next
+        Dim back = mdlColorsConverter.HexVBToRGB(mdlColorsConverter.RGBToHexVB(New mdlColorsConverter.RGBType With {.R = 200, .G = 100, .B = 50}))
+        Assert.Equal({200, 100, 50}, {CInt(back.R), CInt(back.G), CInt(back.B)})
     End Sub
 End Class
