@@ -13,11 +13,11 @@ Public Class clsGTA_Carcols
 
     Public Function LoadFile() As Boolean
         If System.IO.File.Exists(File) = False Then Return False
+        Dim fn As Integer
 
         Try
             Dim b() As String
             Dim c As String
-            Dim fn As Integer
             Dim s As String
             Dim s2 As String
 
@@ -133,7 +133,7 @@ Public Class clsGTA_Carcols
 
                                     lastC = lastC + 1
 
-                                    If lastC2 < (b.Length - 2) Then _
+                                    If lastC2 + 2 <= (b.Length - 2) Then _
                                     ReDim Preserve CarInfo(re2).CarColors(lastC)
                                 Next
 
@@ -156,7 +156,7 @@ Public Class clsGTA_Carcols
                                 ' Same as the two-colour case, four values per group. Example: a
                                 ' name plus 8 values gives 9 parts, lastC2 runs 1 and 5, and the
                                 ' result is 2 entries.
-                                For lastC2 = 1 To (b.Length - 2) Step 4
+                                For lastC2 = 1 To (b.Length - 4) Step 4
                                     ' * * * * * * * * * * * * *
                                     CarInfo4(re4).CarColors(lastC).Col1 = Val(b(lastC2))
                                     CarInfo4(re4).CarColors(lastC).Col2 = Val(b(lastC2 + 1))
@@ -165,7 +165,7 @@ Public Class clsGTA_Carcols
 
                                     lastC = lastC + 1
 
-                                    If lastC2 < (b.Length - 4) Then _
+                                    If lastC2 + 4 <= (b.Length - 4) Then _
                                     ReDim Preserve CarInfo4(re4).CarColors(lastC)
                                 Next
 
@@ -187,6 +187,8 @@ lb_next:
             Me.l = True
             Return True
         Catch ex As Exception
+            ' A line that fails to parse must not leave the file open and locked.
+            FileClose(fn)
             Return False
         End Try
     End Function

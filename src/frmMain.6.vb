@@ -99,7 +99,7 @@ Partial Public Class frmMain
                                         ' empty slot is left at the end. With "name,1,2,3,4" r has
                                         ' 5 parts, j runs 1 and 3, and two pairs are stored; a
                                         ' lone trailing value is ignored.
-                                        If j < r.Length - 2 Then ReDim Preserve CarInfo(n).CarColors(v)
+                                        If j + 2 <= r.Length - 2 Then ReDim Preserve CarInfo(n).CarColors(v)
                                     Next
                                     n = n + 1
                                 Case 3
@@ -114,13 +114,13 @@ Partial Public Class frmMain
                                         li.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, CarInfo4(n4).CarName))
                                     End If
                                     v = 0
-                                    For j = 1 To r.Length - 2 Step 4
+                                    For j = 1 To r.Length - 4 Step 4
                                         CarInfo4(n4).CarColors(v).Col1 = Val(r(j))
                                         CarInfo4(n4).CarColors(v).Col2 = Val(r(j + 1))
                                         CarInfo4(n4).CarColors(v).Col3 = Val(r(j + 2))
                                         CarInfo4(n4).CarColors(v).Col4 = Val(r(j + 3))
                                         v = v + 1
-                                        If j < r.Length - 4 Then ReDim Preserve CarInfo4(n4).CarColors(v)
+                                        If j + 4 <= r.Length - 4 Then ReDim Preserve CarInfo4(n4).CarColors(v)
                                     Next
                                     n4 = n4 + 1
                             End Select
@@ -144,6 +144,7 @@ Partial Public Class frmMain
             LoadFile = True
             Me.Text = File & "      [Carcols Viewer by DALVITIX]"
         Catch
+            FileClose(f)
             LoadFile = False
         End Try
     End Function

@@ -32,7 +32,10 @@ Public Class CarcolsClassTests
     <Fact>
     Public Sub LoadFailuresAndSaveWithoutCar4()
         Assert.False(New clsGTA_Carcols With {.cc_InPutFileName = "/nonexistent/carcols.dat"}.LoadFile())
-        Assert.False(New clsGTA_Carcols With {.cc_InPutFileName = TempFile(Dat("col", "1,2,300", "end"))}.LoadFile())
+        Dim bad = TempFile(Dat("col", "1,2,300", "end"))
+        Assert.False(New clsGTA_Carcols With {.cc_InPutFileName = bad}.LoadFile())
+        ' The failed load has closed the file, so it can be written.
+        IO.File.WriteAllText(bad, "")
 
         Dim c As New clsGTA_Carcols With {.cc_InPutFileName = TempFile(Dat("col", "1,2,3", "end", "car", "a, 0,0", "end"))}
         Assert.True(c.LoadFile())

@@ -66,8 +66,10 @@ Public Class MainFormTests
     <Fact>
     Public Sub LoadFileRefusesAColourValueOver255()
         Dim loaded As Boolean = True
-        OpenMain(Dat("col", "300,0,0", "end", "car", "a, 0,0", "end"), loaded)
+        Dim f = OpenMain(Dat("col", "300,0,0", "end", "car", "a, 0,0", "end"), loaded)
         Assert.False(loaded)
+        ' The failed load has closed the file, so it can be written.
+        IO.File.WriteAllText(GetPrivate(f, "File"), Sample)
     End Sub
 
     ''' <summary>Save as (SaveFileNew to a new path), then Save and a new load use that path.</summary>
