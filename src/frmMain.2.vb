@@ -119,6 +119,10 @@ Partial Public Class frmMain
 
             Dim repl As Integer = -1
             Dim i As Integer
+            ' Cancel at a prompt puts back the slots that were already renumbered before it.
+            Dim oldCar As Cars() = CarInfo.Clone, oldCar4 As Cars4() = CarInfo4.Clone
+            For i = 0 To CarInfo.Length - 1 : oldCar(i).CarColors = CarInfo(i).CarColors.Clone : Next
+            For i = 0 To CarInfo4.Length - 1 : oldCar4(i).CarColors = CarInfo4(i).CarColors.Clone : Next
 
             For i = 0 To CarInfo.Length - 1
                 For k = 0 To CarInfo(i).CarColors.Length - 1
@@ -140,11 +144,12 @@ Partial Public Class frmMain
                                     Case MsgBoxResult.No
                                         repl = 0
                                     Case MsgBoxResult.Cancel
+                                        CarInfo = oldCar
                                         Exit Sub
                                 End Select
-                                ' A value above col.Length - 2, or no choice at all, falls back to
-                                ' colour 0.
-                                If repl > col.Length - 2 Or repl = -1 Then repl = 0
+                                ' A value above col.Length - 2 or below 0, or no choice at all, falls
+                                ' back to colour 0.
+                                If repl > col.Length - 2 Or repl < 0 Then repl = 0
                             End If
                             If .Col1 = IND(0) Then .Col1 = repl
                             If .Col2 = IND(0) Then .Col2 = repl
@@ -176,9 +181,10 @@ Partial Public Class frmMain
                                     Case MsgBoxResult.No
                                         repl = 0
                                     Case MsgBoxResult.Cancel
+                                        CarInfo = oldCar : CarInfo4 = oldCar4
                                         Exit Sub
                                 End Select
-                                If repl > col.Length - 2 Or repl = -1 Then repl = 0
+                                If repl > col.Length - 2 Or repl < 0 Then repl = 0
                             End If
                             If .Col1 = IND(0) Then .Col1 = repl
                             If .Col2 = IND(0) Then .Col2 = repl

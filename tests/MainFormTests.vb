@@ -143,6 +143,15 @@ Public Class MainFormTests
         f.ListView1.Items(1).Selected = True
         Answer(Sub() f.PopUp1(4), Reply(DialogResult.No))
         Assert.Equal("alpha 1,0 0,0", Describe(f).Split(";")(3))
+
+        ' Cancel, at the two-colour or the four-colour prompt, leaves every slot as it was.
+        f = OpenMain(Dat("col", "1,1,1", "2,2,2", "3,3,3", "4,4,4", "end", "car", "a, 3,0, 1,1", "end", "car4", "b, 3,3,3,3, 2,2,2,2", "end"))
+        Dim before = Describe(f)
+        For Each colour In {1, 2}
+            f.ListView1.Items(colour).Selected = True
+            Answer(Sub() f.PopUp1(4), Reply(DialogResult.Cancel))
+            Assert.Equal(before, Describe(f))
+        Next
     End Sub
 
     <Fact>
