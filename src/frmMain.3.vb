@@ -43,7 +43,7 @@ Partial Public Class frmMain
             frmText.TextBox1.ReadOnly = False
             frmText.Text = "Заменить"
             frmText.ShowDialog()
-            temp = Split(tempstr, "#", 1)
+            temp = Split(tempstr, "#", 2)
             tempstr = temp(0)
             ' Text that is blank once tabs and line breaks count as spaces, or that holds no
             ' comma, leaves the vehicle unchanged.
@@ -126,7 +126,7 @@ Partial Public Class frmMain
             ' Lines are split on CR LF only.
             temp5 = Split(tempstr, vbCrLf)
             For i1 = 0 To temp5.Length - 1
-                temp2 = Split(temp5(i1), "#", 1)
+                temp2 = Split(temp5(i1), "#", 2)
                 ' A line that begins with # is dropped entirely.
                 If Mid(temp2(0), 1, 1) = "#" Then temp2(0) = ""
                 temp5(i1) = temp2(0)
@@ -209,7 +209,7 @@ Partial Public Class frmMain
             frmText.TextBox1.ReadOnly = False
             frmText.Text = "Заменить"
             frmText.ShowDialog()
-            temp = Split(tempstr, "#", 1)
+            temp = Split(tempstr, "#", 2)
             tempstr = temp(0)
             If Trim(tempstr.Replace(vbTab, " ").Replace(vbCr, " ").Replace(vbLf, " ")) = "" Then Exit Sub
             If InStr(tempstr, ",") = 0 Then Exit Sub
@@ -273,7 +273,7 @@ Partial Public Class frmMain
             q = IND(3)
             temp5 = Split(tempstr, vbCrLf)
             For i1 = 0 To temp5.Length - 1
-                temp2 = Split(temp5(i1), "#", 1)
+                temp2 = Split(temp5(i1), "#", 2)
                 If Mid(temp2(0), 1, 1) = "#" Then temp2(0) = ""
                 temp5(i1) = temp2(0)
             Next

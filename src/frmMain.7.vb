@@ -103,6 +103,7 @@ Partial Public Class frmMain
             End If
         Next
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 #End Region
 #Region "Вытягивание цветов"
