@@ -296,7 +296,7 @@ lb_next:
         Dim ic As Integer
         Dim cv As String
         ' arr(0) is the name slot, so values start at index 1.
-        For ii = 1 To (arr.Length - 1) Step 2
+        For ii = 1 To (arr.Length - 2) Step 2
             ReDim Preserve CarInfo(i).CarColors(ic)
 
             cv = Val(Trim(arr(ii)))
@@ -328,7 +328,7 @@ lb_next:
         Dim ii As Integer
 
         Dim cv As String
-        For ii = 1 To (arr.Length - 1) Step 2
+        For ii = 1 To (arr.Length - 2) Step 2
             ReDim Preserve CarInfo(i).CarColors(ic)
 
             cv = Val(Trim(arr(ii)))
@@ -356,7 +356,7 @@ lb_next:
         Dim ii As Integer
         Dim ic As Integer
         Dim cv As String
-        For ii = 1 To (arr.Length - 1) Step 4
+        For ii = 1 To (arr.Length - 4) Step 4
             ReDim Preserve CarInfo4(i).CarColors(ic)
 
             cv = Val(Trim(arr(ii)))
@@ -395,7 +395,7 @@ lb_next:
         Dim ii As Integer
 
         Dim cv As String
-        For ii = 1 To (arr.Length - 1) Step 4
+        For ii = 1 To (arr.Length - 4) Step 4
             ReDim Preserve CarInfo4(i).CarColors(ic)
 
             cv = Val(Trim(arr(ii)))

@@ -373,14 +373,12 @@ Partial Public Class frmMain
         Dim t As String
         ' Replaces all existing combinations. If arr holds only the name, one pair (0,0) remains.
         ReDim CarInfo(i).CarColors(0)
-        For c = 1 To arr.Length - 1 Step 2
+        For c = 1 To arr.Length - 2 Step 2
             ReDim Preserve CarInfo(i).CarColors(nV)
             t = Val(arr(c))
             If t < 0 Then t = 0
             If t > col.Length - 1 Then t = col.Length - 1
             CarInfo(i).CarColors(nV).Col1 = t
-            ' With an odd count, arr(c+1) fails and Resume Next skips the assignment, so t keeps
-            ' Col1 and the last pair gets the same colour twice.
             t = Val(arr(c + 1))
             If t < 0 Then t = 0
             If t > col.Length - 1 Then t = col.Length - 1
@@ -398,7 +396,7 @@ Partial Public Class frmMain
         Dim all As Integer = CarInfo(i).CarColors.Length
         Dim c As Integer
         Dim t As String
-        For c = 1 To arr.Length - 1 Step 2
+        For c = 1 To arr.Length - 2 Step 2
             ReDim Preserve CarInfo(i).CarColors(all)
             t = Val(arr(c))
             If t < 0 Then t = 0

@@ -144,7 +144,7 @@ Partial Public Class frmMain
         On Error Resume Next
         CarInfo4(i).CarColors = Nothing
         Dim j, n As Integer, colc As String
-        For j = 1 To arr.Length - 1 Step 4
+        For j = 1 To arr.Length - 4 Step 4
             ReDim Preserve CarInfo4(i).CarColors(n)
             ' Val reads the leading number, so text without one gives 0. colc is a String, so the
             ' comparisons convert it back to a number.
@@ -179,7 +179,7 @@ Partial Public Class frmMain
     Sub C4Add(ByVal i As Integer, ByVal arr As String())
         On Error Resume Next
         Dim j As Integer, n As Integer = CarInfo4(i).CarColors.Length, colc As String
-        For j = 1 To arr.Length - 1 Step 4
+        For j = 1 To arr.Length - 4 Step 4
             ReDim Preserve CarInfo4(i).CarColors(n)
             colc = Val(Trim(arr(j)))
             If colc < 0 Then colc = 0

@@ -8,10 +8,10 @@ Public Class CarcolsClassTests
         Assert.Equal("delta", c.CarInfo4(1).CarName)
         Assert.Equal("sa", c.FileFormat)
 
-        c.C2Replace(0, {"alpha", "9", "-2"})
+        c.C2Replace(0, {"alpha", "9", "-2", "1"})
         c.C2Add(1, {"", "2", "3"})
         c.C4Replace(0, {"", "1", "2", "3", "99"})
-        c.C4Add(1, {"", "-5", "0", "1", "2"})
+        c.C4Add(1, {"", "-5", "0", "1", "2", "3"})
         Dim target = IO.Path.GetTempFileName()
         c.cc_OutPutFileName = target
         Assert.True(c.SaveFileNew())
@@ -21,6 +21,7 @@ Public Class CarcolsClassTests
         Assert.True(d.LoadFile())
         Assert.Equal(0, d.col(3).R)
         Assert.Equal(255, d.col(3).G)
+        Assert.Single(d.CarInfo(0).CarColors)
         Assert.Equal({3, 0}, {d.CarInfo(0).CarColors(0).Col1, d.CarInfo(0).CarColors(0).Col2})
         Assert.Equal({1, 1, 2, 3}, {d.CarInfo(1).CarColors(0).Col1, d.CarInfo(1).CarColors(0).Col2, d.CarInfo(1).CarColors(1).Col1, d.CarInfo(1).CarColors(1).Col2})
         Assert.Equal({1, 2, 3, 3}, {d.CarInfo4(0).CarColors(0).Col1, d.CarInfo4(0).CarColors(0).Col2, d.CarInfo4(0).CarColors(0).Col3, d.CarInfo4(0).CarColors(0).Col4})

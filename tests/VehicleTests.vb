@@ -108,14 +108,14 @@ Public Class VehicleTests
     ''' PopUp2 through frmText: a line without a name changes the shown vehicle, with indices
     ''' clamped to the palette; a name in use changes that vehicle; a new name adds one. Several
     ''' lines: a named line replaces or adds, the nameless lines after it add to it, # lines are
-    ''' skipped.
+    ''' skipped. A lone value after the last full pair is dropped.
     ''' </summary>
     <Fact>
     Public Sub TwoColourVehiclesByText()
         Dim f = OpenMain(Sample)
         Dim seen = Answer(Sub() f.PopUp2(1), Reply(DialogResult.OK))
         Assert.Contains("alpha, 3,1, 0,2", seen(0))
-        Answer(Sub() f.PopUp2(2), Typed(", 9,-1"))
+        Answer(Sub() f.PopUp2(2), Typed(", 9,-1, 2"))
         Assert.Equal("3,0", Pairs(f.CarInfo(0)))
         Answer(Sub() f.PopUp2(2), Typed("beta, 2,3"), Reply(DialogResult.Yes))
         Assert.Equal("2,3", Pairs(f.CarInfo(1)))
@@ -124,26 +124,27 @@ Public Class VehicleTests
         Assert.Equal("1:alpha 2:beta 3:omega", Names(f.List2))
         Assert.Equal("0,1", Pairs(f.CarInfo(2)))
 
-        Answer(Sub() f.PopUp2(3), Typed("beta, 1,1" & vbLf & ", 2,2" & vbLf & "# note" & vbLf & "zeta, 3,3"))
+        Answer(Sub() f.PopUp2(3), Typed("beta, 1,1" & vbLf & ", 2,2, 1" & vbLf & "# note" & vbLf & "zeta, 3,3"))
         Assert.Equal("1,1 2,2", Pairs(f.CarInfo(1)))
         Assert.Equal("4:zeta", Names(f.List2).Split(" ")(3))
         Assert.Equal("3,3", Pairs(f.CarInfo(3)))
     End Sub
 
+    ''' <summary>The same for PopUp3; values after the last full group of four are dropped.</summary>
     <Fact>
     Public Sub FourColourVehiclesByText()
         Dim f = OpenMain(Sample)
         f.ListView3.Items(0).Selected = True
         Dim seen = Answer(Sub() f.PopUp3(1), Reply(DialogResult.OK))
         Assert.Contains("gamma, 0,1,2,3", seen(0))
-        Answer(Sub() f.PopUp3(2), Typed(", 9,-1,2,2"))
+        Answer(Sub() f.PopUp3(2), Typed(", 9,-1,2,2, 1,2"))
         Assert.Equal("3,0,2,2", Groups(f.CarInfo4(0)))
         Answer(Sub() f.PopUp3(2), Typed("delta, 1,1,1,1"), Reply(DialogResult.Yes))
         Assert.Equal("1,1,1,1", Groups(f.CarInfo4(1)))
         Answer(Sub() f.PopUp3(2), Typed("omega, 0,1,2,3"), Reply(DialogResult.Yes))
         Assert.Equal("1:gamma 2:delta 3:omega", Names(f.ListView3))
 
-        Answer(Sub() f.PopUp3(3), Typed("delta, 2,2,2,2" & vbLf & ", 3,3,3,3" & vbLf & "zeta, 0,0,0,0"))
+        Answer(Sub() f.PopUp3(3), Typed("delta, 2,2,2,2" & vbLf & ", 3,3,3,3, 1" & vbLf & "zeta, 0,0,0,0"))
         Assert.Equal("2,2,2,2 3,3,3,3", Groups(f.CarInfo4(1)))
         Assert.Equal("zeta", f.CarInfo4(3).CarName)
     End Sub
