@@ -180,9 +180,7 @@ Public Class clsGTA_Carcols
 lb_next:
             Loop
 
-            Dim fo(0) As Integer
-            fo(0) = fn
-            FileClose(fo)
+            FileClose(fn)
 
             Me.l = True
             Return True
@@ -266,9 +264,7 @@ lb_next:
             FileOpen(fn, NewFile, OpenMode.Output, OpenAccess.Write, OpenShare.LockReadWrite)
             Print(fn, s12)
 
-            Dim fo(0) As Integer
-            fo(0) = fn
-            FileClose(fo)
+            FileClose(fn)
 
             ' After a successful save, the next LoadFile reads the file just written.
             File = NewFile

@@ -105,22 +105,22 @@ Public Class frmAdd
     Dim Sel As Integer = ComboBox1.SelectedIndex
     ' RGB packs the colour as a Win32 value (R + G*256 + B*65536), which FromWin32 unpacks. For
     ' example, R=255, G=0, B=0 gives 255, which is red.
-    PictureBox2.BackColor = ColorTranslator.FromWin32(RGB(CInt(frmMain.col(Sel).R), CInt(frmMain.col(Sel).G), CInt(frmMain.col(Sel).B)))
+    PictureBox2.BackColor = ColorTranslator.FromWin32(RGB(frmMain.col(Sel).R, frmMain.col(Sel).G, frmMain.col(Sel).B))
   End Sub
 
   Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
     Dim Sel As Integer = ComboBox2.SelectedIndex
-    PictureBox3.BackColor = ColorTranslator.FromWin32(RGB(CInt(frmMain.col(Sel).R), CInt(frmMain.col(Sel).G), CInt(frmMain.col(Sel).B)))
+    PictureBox3.BackColor = ColorTranslator.FromWin32(RGB(frmMain.col(Sel).R, frmMain.col(Sel).G, frmMain.col(Sel).B))
   End Sub
 
   Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
     Dim Sel As Integer = ComboBox3.SelectedIndex
-    PictureBox4.BackColor = ColorTranslator.FromWin32(RGB(CInt(frmMain.col(Sel).R), CInt(frmMain.col(Sel).G), CInt(frmMain.col(Sel).B)))
+    PictureBox4.BackColor = ColorTranslator.FromWin32(RGB(frmMain.col(Sel).R, frmMain.col(Sel).G, frmMain.col(Sel).B))
   End Sub
 
   Private Sub ComboBox4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox4.SelectedIndexChanged
     Dim Sel As Integer = ComboBox4.SelectedIndex
-    PictureBox5.BackColor = ColorTranslator.FromWin32(RGB(CInt(frmMain.col(Sel).R), CInt(frmMain.col(Sel).G), CInt(frmMain.col(Sel).B)))
+    PictureBox5.BackColor = ColorTranslator.FromWin32(RGB(frmMain.col(Sel).R, frmMain.col(Sel).G, frmMain.col(Sel).B))
   End Sub
 
   Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click

@@ -371,7 +371,7 @@ Partial Public Class frmMain
                 If j <> SelectedIndex Then
                     CarColoss(i) = CarInfo4(j)
                     Dim sTemp As ListViewItem = _
-                    ListView3.Items.Add((i + 1))
+                    ListView3.Items.Add(i + 1)
                     If sTemp.SubItems.Count > 1 Then
                         sTemp.SubItems(1).Text = CarColoss(i).CarName
                     Else
@@ -417,7 +417,7 @@ Partial Public Class frmMain
                 If j <> SelectedIndex Then
                     CarColoss(i) = CarInfo(j)
                     Dim sTemp As ListViewItem = _
-                    List2.Items.Add((i + 1))
+                    List2.Items.Add(i + 1)
                     If sTemp.SubItems.Count > 1 Then
                         sTemp.SubItems(1).Text = CarColoss(i).CarName
                     Else

@@ -53,7 +53,7 @@ Partial Public Class frmMain
                     Else
                         Dim File2 As New FileStream(Me.File + ".sacs", FileMode.Create)
                         Dim Writer2 As New BinaryWriter(File2)
-                        Writer2.Write((ColorsConvert()))
+                        Writer2.Write(ColorsConvert())
                         File2.Close()
                         er(2) = 1
                         ComArr(i, 0) = 1

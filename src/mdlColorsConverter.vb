@@ -78,7 +78,7 @@ Module mdlColorsConverter
         RGBToCMYK.C = 255 - From.R
         RGBToCMYK.M = 255 - From.G
         RGBToCMYK.Y = 255 - From.B
-        i = MinValue((RGBToCMYK.C), (RGBToCMYK.M), (RGBToCMYK.Y))
+        i = MinValue(RGBToCMYK.C, RGBToCMYK.M, RGBToCMYK.Y)
         RGBToCMYK.K = i
         If RGBToCMYK.K > 0 Then
             RGBToCMYK.C = RGBToCMYK.C - i
@@ -128,22 +128,22 @@ Module mdlColorsConverter
         If From.C + From.K < 255 Then
             CMYKToRGB.R = 255 - (From.C + From.K)
         Else
-            CMYKToRGB.R = &H0I
+            CMYKToRGB.R = 0
         End If
         If From.M + From.K < 255 Then
             CMYKToRGB.G = 255 - (From.M + From.K)
         Else
-            CMYKToRGB.G = &H0I
+            CMYKToRGB.G = 0
         End If
         If From.Y + From.K < 255 Then
             CMYKToRGB.B = 255 - (From.Y + From.K)
         Else
-            CMYKToRGB.B = &H0I
+            CMYKToRGB.B = 0
         End If
     End Function
     Function YUVToRGB(ByRef From As YUV) As RGBType
-        YUVToRGB.R = Math.Min(255, Math.Max(0, From.Y + CShort(CShort(CShort(From.U) * 2.0 And &HFFFFS) - 256)))
-        YUVToRGB.B = Math.Min(255, Math.Max(0, From.Y + CShort(CShort(CShort(From.V) * 2.0 And &HFFFFS) - 256)))
+        YUVToRGB.R = Math.Min(255, Math.Max(0, From.Y + From.U * 2 - 256))
+        YUVToRGB.B = Math.Min(255, Math.Max(0, From.Y + From.V * 2 - 256))
         YUVToRGB.G = Math.Min(255, Math.Max(0, (From.Y - 0.299 * YUVToRGB.R - 0.114 * YUVToRGB.B) / 0.587))
     End Function
     Function YIQToRGB(ByRef From As YIQ) As RGBType
