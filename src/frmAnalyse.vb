@@ -10,10 +10,9 @@ Public Class frmAnalyse
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        ' Timer here is an Integer loop counter, unrelated to Timer1.
         Dim id, id2, i, c As Integer ' Temp variables
         Dim sIdx As Integer ' Index for second array
-        Dim Timer As Integer
+        Dim j As Integer
         Dim SuccessString As String
         Dim Newcol() As frmMain.Colors
         Dim fl As Boolean
@@ -23,7 +22,6 @@ Public Class frmAnalyse
         ' =============================
         Dim sPairs() As S
         sPairs = Nothing
-        i = Timer = id = sIdx = 0
 
         ' Поиск дубликатов в массиве
         For i = 0 To frmMain.col.Length - 1
@@ -32,7 +30,7 @@ Public Class frmAnalyse
             fl = False
 
             ' Сравниваем новый цвет со всеми последующими. Это сделано для того, чтобы исключить повторения пар в процессе анализа (1,2<-> 2,1 - одно и то же).
-            For Timer = i + 1 To frmMain.col.Length - 1
+            For j = i + 1 To frmMain.col.Length - 1
 
                 ' Проверяем - первый ли это цвет не найденной пары и если нет, то проверяем все предыдущие пары с тем же индексом.
                 If Not IsNothing(sPairs) Then
@@ -40,17 +38,17 @@ Public Class frmAnalyse
                     ' A color already filed under an earlier group, as original or member, is
                     ' skipped, so no index lands in two groups.
                     For id2 = 0 To sPairs.Length - 1
-                        If Timer = sPairs(id2).Index Then GoTo NextColor
+                        If j = sPairs(id2).Index Then GoTo NextColor
 
                         For c = 0 To sPairs(id2).sArr.Length - 1
-                            If Timer = sPairs(id2).sArr(c) Then GoTo NextColor 'Если текущий цвет уже входит в пару - проверять самого себя не надо
+                            If j = sPairs(id2).sArr(c) Then GoTo NextColor 'Если текущий цвет уже входит в пару - проверять самого себя не надо
                         Next
                     Next
                 End If
 
 
                 Dim temp2 As frmMain.Colors
-                temp2 = frmMain.col(Timer)
+                temp2 = frmMain.col(j)
 
                 ' Only B, G and R are compared.
                 If (temp.B = temp2.B And temp.G = temp2.G And temp.R = temp2.R) Then
@@ -66,12 +64,12 @@ Public Class frmAnalyse
 
                     ReDim Preserve sPairs(sIdx - 1).sArr(id)
 
-                    sPairs(sIdx - 1).sArr(id) = Timer
+                    sPairs(sIdx - 1).sArr(id) = j
                     id += 1
                 End If
 
 NextColor:
-            Next Timer
+            Next j
             ' Restarts the member count so the next group's sArr begins at 0.
             id = 0
 
@@ -87,15 +85,14 @@ NextColor:
                 ' Each line reads the original index, a colon, then the member indices separated
                 ' by spaces.
                 SuccessString &= vbNewLine & sPairs(i).Index & " :"
-                For Timer = 0 To sPairs(i).sArr.Length - 1
-                    SuccessString &= sPairs(i).sArr(Timer) & " "
+                For j = 0 To sPairs(i).sArr.Length - 1
+                    SuccessString &= sPairs(i).sArr(j) & " "
                 Next
             Next
 
             MsgBox(SuccessString)
 
-            ' 36 is Yes/No buttons with a question icon; 6 is the Yes result.
-            If MsgBox("Найдено совпадение цветов. Удалить их?", 36, "Оптимизация") = 6 Then
+            If MsgBox("Найдено совпадение цветов. Удалить их?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Оптимизация") = MsgBoxResult.Yes Then
 
                 GroupBox1.Enabled = False
                 sIdx = 0 'Id array 2
@@ -109,10 +106,10 @@ NextColor:
 
                     Newid(i) = -1
 
-                    For Timer = 0 To sPairs.Length - 1
-                        id2 = sPairs(Timer).Index
-                        For c = 0 To sPairs(Timer).sArr.Length - 1
-                            id = sPairs(Timer).sArr(c)
+                    For j = 0 To sPairs.Length - 1
+                        id2 = sPairs(j).Index
+                        For c = 0 To sPairs(j).sArr.Length - 1
+                            id = sPairs(j).sArr(c)
                             ' A member takes the new index of its group's Index, computed
                             ' earlier because Index is lower; sIdx counts the members so far.
                             If i = id Then
@@ -131,15 +128,15 @@ NextColor:
                 c = 0
                 id2 = 0
                 sIdx = 0
-                Timer = 0
+                j = 0
 
                 ' Keeps every color that is not some group's member, in its old order, so
                 ' originals stay.
                 For i = 0 To frmMain.col.Length - 1
                     Dim toDel As Boolean = True
-                    For Timer = 0 To sPairs.Length - 1
-                        For c = 0 To sPairs(Timer).sArr.Length - 1
-                            id = sPairs(Timer).sArr(c)
+                    For j = 0 To sPairs.Length - 1
+                        For c = 0 To sPairs(j).sArr.Length - 1
+                            id = sPairs(j).sArr(c)
                             If i = id Then toDel = False
 
                         Next
@@ -173,7 +170,7 @@ NextColor:
                 Timer1.Enabled = True
             End If
         Else
-            MsgBox("Совпадений не найдено!", 64, "Оптимизация")
+            MsgBox("Совпадений не найдено!", MsgBoxStyle.Information, "Оптимизация")
         End If
 
     End Sub
@@ -222,13 +219,12 @@ NextColor:
 
         Dim id, id2, i, c As Integer ' Temp variables
         Dim sIdx As Integer ' Index for second array
-        Dim Timer As Integer
+        Dim j As Integer
         Dim SuccessString As String
         Dim Newcol() As frmMain.Colors
 
         Dim sPairs() As S
         sPairs = Nothing
-        i = Timer = id = sIdx = 0
 
 
         Dim fl As Boolean
@@ -240,7 +236,7 @@ NextColor:
             fl = False
 
             ' Сравниваем новый цвет со всеми последующими. Это сделано для того, чтобы исключить повторения пар в процессе анализа (1,2<-> 2,1 - одно и то же).
-            For Timer = i + 1 To frmMain.col.Length - 1
+            For j = i + 1 To frmMain.col.Length - 1
 
                 ' Проверяем - первый ли это цвет не найденной пары и если нет, то проверяем все предыдущие пары с тем же индексом.
                 If Not IsNothing(sPairs) Then
@@ -248,10 +244,10 @@ NextColor:
                     ' Same skip rule as in Button1_Click. A member of an earlier group opens
                     ' no group of its own, so no colour joins one beyond the original's tolerance.
                     For id2 = 0 To sPairs.Length - 1
-                        If Timer = sPairs(id2).Index Then GoTo NextColor
+                        If j = sPairs(id2).Index Then GoTo NextColor
 
                         For c = 0 To sPairs(id2).sArr.Length - 1
-                            If Timer = sPairs(id2).sArr(c) Then GoTo NextColor 'Если текущий цвет уже входит в пару - проверять самого себя не надо
+                            If j = sPairs(id2).sArr(c) Then GoTo NextColor 'Если текущий цвет уже входит в пару - проверять самого себя не надо
                             If i = sPairs(id2).sArr(c) Then GoTo NextColor
                         Next
                     Next
@@ -259,7 +255,7 @@ NextColor:
 
 
                 Dim temp2 As frmMain.Colors
-                temp2 = frmMain.col(Timer)
+                temp2 = frmMain.col(j)
 
                 ' A color joins a group when Podh finds it within tolerance of that group's
                 ' original. Members are checked only against the original, not against each other:
@@ -275,12 +271,12 @@ NextColor:
 
                     ReDim Preserve sPairs(sIdx - 1).sArr(id)
 
-                    sPairs(sIdx - 1).sArr(id) = Timer
+                    sPairs(sIdx - 1).sArr(id) = j
                     id += 1
                 End If
 
 NextColor:
-            Next Timer
+            Next j
             id = 0
 
         Next i
@@ -293,14 +289,14 @@ NextColor:
         If Not IsNothing(sPairs) Then
             For i = 0 To sPairs.Length - 1
                 SuccessString &= vbNewLine & sPairs(i).Index & " :"
-                For Timer = 0 To sPairs(i).sArr.Length - 1
-                    SuccessString &= sPairs(i).sArr(Timer) & " "
+                For j = 0 To sPairs(i).sArr.Length - 1
+                    SuccessString &= sPairs(i).sArr(j) & " "
                 Next
             Next
 
             MsgBox(SuccessString)
 
-            If MsgBox("Найдены похожие цвета. Удалить их?", 36, "Оптимизация") = 6 Then
+            If MsgBox("Найдены похожие цвета. Удалить их?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Оптимизация") = MsgBoxResult.Yes Then
 
                 GroupBox1.Enabled = False
 
@@ -316,10 +312,10 @@ NextColor:
 
                     Newid(i) = -1
 
-                    For Timer = 0 To sPairs.Length - 1
-                        id2 = sPairs(Timer).Index
-                        For c = 0 To sPairs(Timer).sArr.Length - 1
-                            id = sPairs(Timer).sArr(c)
+                    For j = 0 To sPairs.Length - 1
+                        id2 = sPairs(j).Index
+                        For c = 0 To sPairs(j).sArr.Length - 1
+                            id = sPairs(j).sArr(c)
                             ' A member takes the new index of its group's Index, computed
                             ' earlier because Index is lower; sIdx counts the members so far.
                             If i = id Then
@@ -340,13 +336,13 @@ NextColor:
                 c = 0
                 id2 = 0
                 sIdx = 0
-                Timer = 0
+                j = 0
 
                 For i = 0 To frmMain.col.Length - 1
                     Dim toDel As Boolean = True
-                    For Timer = 0 To sPairs.Length - 1
-                        For c = 0 To sPairs(Timer).sArr.Length - 1
-                            id = sPairs(Timer).sArr(c)
+                    For j = 0 To sPairs.Length - 1
+                        For c = 0 To sPairs(j).sArr.Length - 1
+                            id = sPairs(j).sArr(c)
                             If i = id Then toDel = False
 
                         Next
@@ -375,7 +371,7 @@ NextColor:
                 Timer1.Enabled = True
             End If
         Else
-            MsgBox("Совпадений не найдено!", 64, "Оптимизация")
+            MsgBox("Совпадений не найдено!", MsgBoxStyle.Information, "Оптимизация")
         End If
     End Sub
     ''' <summary>
@@ -499,13 +495,13 @@ NextColor:
         Next
 
         If SuccessString = "" Then
-            MsgBox("Неиспользуемых цветов не найдено!", 64, "Оптимизация")
+            MsgBox("Неиспользуемых цветов не найдено!", MsgBoxStyle.Information, "Оптимизация")
             Exit Sub
         End If
 
         MsgBox(SuccessString)
 
-        If MsgBox("Найдены неиспользуемые цвета. Удалить их?", 36, "Оптимизация") = 6 Then
+        If MsgBox("Найдены неиспользуемые цвета. Удалить их?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Оптимизация") = MsgBoxResult.Yes Then
             GroupBox1.Enabled = False
             frmMain.col = Newcol
             Renumber(Newid)
