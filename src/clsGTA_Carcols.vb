@@ -2,7 +2,7 @@ Public Class clsGTA_Carcols
 
     Private File As String
     Private NewFile As String
-    Private l As Boolean
+    Private Loaded As Boolean
     Private index As Integer
 
     Public col() As Colors
@@ -182,7 +182,7 @@ lb_next:
 
             FileClose(fn)
 
-            Me.l = True
+            Me.Loaded = True
             Return True
         Catch ex As Exception
             ' A line that fails to parse must not leave the file open and locked.

@@ -64,7 +64,7 @@ Partial Public Class frmMain
 	End Sub
 
     Private Sub lr1_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles lr1.SelectedIndexChanged
-        If l = True Then
+        If Loaded = True Then
 			' The item position is used as the channel value, so item n of each list must stand
 			' for n.
 			PictureBox1.BackColor = ColorTranslator.FromWin32(RGB(lr1.SelectedIndex, lg1.SelectedIndex, lb1.SelectedIndex))
@@ -72,13 +72,13 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub lg1_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles lg1.SelectedIndexChanged
-        If l = True Then
+        If Loaded = True Then
 			PictureBox1.BackColor = ColorTranslator.FromWin32(RGB(lr1.SelectedIndex, lg1.SelectedIndex, lb1.SelectedIndex))
         End If
     End Sub
 
     Private Sub lb1_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles lb1.SelectedIndexChanged
-		If l = True Then
+		If Loaded = True Then
 			PictureBox1.BackColor = ColorTranslator.FromWin32(RGB(lr1.SelectedIndex, lg1.SelectedIndex, lb1.SelectedIndex))
         End If
     End Sub

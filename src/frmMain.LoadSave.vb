@@ -140,7 +140,7 @@ Partial Public Class frmMain
             List2.Items(0).Selected = True
             ListView1.Items(0).Selected = True
             FileClose(f)
-            l = True
+            Loaded = True
             LoadFile = True
             Me.Text = File & "      [Carcols Viewer by DALVITIX]"
         Catch

@@ -44,9 +44,9 @@ Partial Public Class frmMain
                         er(0) = 1
                     End If
                 Case "extrcs"
-                    ' Rejected when l is False or an export already ran. The output path is
+                    ' Rejected when Loaded is False or an export already ran. The output path is
                     ' Me.File plus ".sacs", so it uses whatever file an earlier argument loaded.
-                    If er(2) = 1 Or l = False Then
+                    If er(2) = 1 Or Loaded = False Then
                         errPar = 1
                         ComArr(i, 0) = 0
                         ComArr(i, 1) = Trim(arr(i))

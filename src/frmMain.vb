@@ -44,7 +44,7 @@ Partial Public Class frmMain
     Dim File As String
 
     Dim NewFile As String
-    Dim l As Boolean
+    Dim Loaded As Boolean
     Dim index As Integer
     Private GC As System.Drawing.Color
     ''' <summary>
